@@ -1,0 +1,42 @@
+''' <summary>
+''' The program folder is the runner's folder (the entry assembly's), shared by every test: each
+''' test clears the files the jobs write before it starts.
+''' </summary>
+Module TestFolder
+    Public ReadOnly Dir As String = Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly().Location)
+
+    Public Function FilePath(ByVal name As String) As String
+        Return Path.Combine(Dir, name)
+    End Function
+
+    Public Sub Fresh(ByVal ParamArray ini As String())
+        For Each name In New String() {"brilavio.ini", "brilavio.log", "brilavio_bak.log", "BrilaVio.CSV", "BrilaVio.csv",
+                                       "Tle.txt", "BrilaVio.tle", "BrilaVio.mc1", "zenteto_solid.elm", "tle-new.txt",
+                                       "amateur.txt", "ZENTETO.ELM", "zenteto_new.elm"}
+            File.Delete(FilePath(name))
+        Next
+        If ini.Length > 0 Then File.WriteAllLines(FilePath("brilavio.ini"), ini)
+    End Sub
+
+    ''' <summary>Opens the main form as the program does and lets its Load run.</summary>
+    Public Function StartForm1() As brilavio.Form1
+        Dim form As New brilavio.Form1()
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    ''' <summary>Pumps messages until the condition holds or the seconds run out.</summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20) As Boolean
+        Dim limit = DateTime.Now.AddSeconds(seconds)
+        While Not condition() AndAlso DateTime.Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+
+    Public Function ReadLog() As String
+        Return File.ReadAllText(FilePath("brilavio.log"))
+    End Function
+End Module
