@@ -216,13 +216,12 @@ Public Class tle_setup
         DataGridView2.Rows.Clear()
         While sr.Peek() > -1
             l_moji = sr.ReadLine
-            ' Reading stops as soon as the stream is at its end. A record is therefore added only
-            ' when more text follows its third line.
+            ' Reading stops as soon as the stream is at its end, so an incomplete last record is
+            ' not added.
             If sr.Peek() = -1 Then Exit While
             l_moji_n = sr.ReadLine
             If sr.Peek() = -1 Then Exit While
             l_moji_k = sr.ReadLine
-            If sr.Peek() = -1 Then Exit While
 
             DataGridView2.Rows.Add()
             line = DataGridView2.RowCount - 1
@@ -372,7 +371,7 @@ Public Class tle_setup
                     e.RowBounds.Left, e.RowBounds.Top, .RowHeadersWidth, e.RowBounds.Height)
                 bounds.Inflate(-2, -2)
                 TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), _
-                                      e.InheritedRowStyle.Font, bounds, e.InheritedRowStyle.ForeColor, _
+                                      If(e.InheritedRowStyle.Font, .Font), bounds, e.InheritedRowStyle.ForeColor, _
                                       TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
             End If
         End With
@@ -387,7 +386,7 @@ Public Class tle_setup
                     e.RowBounds.Left, e.RowBounds.Top, .RowHeadersWidth, e.RowBounds.Height)
                 bounds.Inflate(-2, -2)
                 TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), _
-                                      e.InheritedRowStyle.Font, bounds, e.InheritedRowStyle.ForeColor, _
+                                      If(e.InheritedRowStyle.Font, .Font), bounds, e.InheritedRowStyle.ForeColor, _
                                       TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
             End If
         End With

@@ -36,6 +36,36 @@ Module TestFolder
         Return condition()
     End Function
 
+    ''' <summary>
+    ''' Runs the action on the first open form that matches, once it shows, from a timer that also
+    ''' ticks inside a modal loop (ShowDialog, MsgBox).
+    ''' </summary>
+    Public Sub WhenShown(ByVal match As Func(Of Form, Boolean), ByVal action As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim found = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso match(f))
+                                   If found Is Nothing Then Return
+                                   timer.Dispose()
+                                   action(found)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Fills TextBox1, TextBox2 ... of the settings screen T and presses its 登録.</summary>
+    Public Sub WhenShownSave(Of T As Form)(ByVal ParamArray values As String())
+        WhenShown(Function(f) TypeOf f Is T, Sub(f)
+                                                 For i = 0 To values.Length - 1
+                                                     f.Controls("TextBox" & (i + 1)).Text = values(i)
+                                                 Next
+                                                 DirectCast(f.Controls("Button1"), Button).PerformClick()
+                                             End Sub)
+    End Sub
+
+    ''' <summary>Answers the next message box (MsgBox) with the given result.</summary>
+    Public Sub AnswerMessageBox(ByVal answer As DialogResult)
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = answer)
+    End Sub
+
     Public Function ReadLog() As String
         Return File.ReadAllText(FilePath("brilavio.log"))
     End Function
