@@ -193,6 +193,10 @@ Public Class Form1
         If SPACE_TRACK_PASSWORD = "ERROR" Then SPACE_TRACK_PASSWORD = ""
         logdata_init = "SPACE_TRACK_PASSWORD：　" & "********"
         logmake_sp(logdata_init)
+        SPACE_TRACK_URL = GetINIValue("URL", "SPACE_TRACK", My.Application.Info.DirectoryPath + "\brilavio.ini")
+        If SPACE_TRACK_URL = "ERROR" Then SPACE_TRACK_URL = "https://www.space-track.org"
+        logdata_init = "SPACE_TRACK_URL：　" & SPACE_TRACK_URL
+        logmake_sp(logdata_init)
 
         ' Without Space-Track credentials, both the single download and the full run, which the
         ' scheduler also uses, are disabled.
@@ -826,7 +830,7 @@ Public Class Form1
             'ステージ0
             stage = 0
             ' stage is reset for every attempt, and the thresholds below count from zero.
-            WebBrowser1.Url = New Uri("https://www.space-track.org/auth/login")
+            WebBrowser1.Url = New Uri(SPACE_TRACK_URL & "/auth/login")
             ' ステージ２完了
             While stage < 2
                 System.Threading.Thread.Sleep(1000)
@@ -934,7 +938,6 @@ Public Class Form1
         Dim Elements As HtmlElementCollection = WebBrowser1.Document.All
         Dim inputs As HtmlElementCollection = Elements.GetElementsByName("identity")
         ' The login page must have a field named 'identity'; inputs(0) throws if it is missing.
-        inputs(0).Focus()
         inputs(0).InnerText = SPACE_TRACK_ID
 
         Label6.Text = "ダウロード処理　ＩＤセット"
@@ -949,7 +952,6 @@ Public Class Form1
 
         Dim Elements As HtmlElementCollection = WebBrowser1.Document.All
         Dim inputs As HtmlElementCollection = Elements.GetElementsByName("password")
-        inputs(0).Focus()
         inputs(0).InnerText = SPACE_TRACK_PASSWORD
 
         Label6.Text = "ダウロード処理　パスワード"
@@ -974,7 +976,7 @@ Public Class Form1
 
     Private Sub dl_gamen()
 
-        WebBrowser1.Url = New Uri("https://www.space-track.org/#recent")
+        WebBrowser1.Url = New Uri(SPACE_TRACK_URL & "/#recent")
 
         Label6.Text = "ダウロード処理　ダウンロード"
 
@@ -998,7 +1000,7 @@ Public Class Form1
         Dim uritxt As String
         ' Asks for sets with an epoch within the last 30 days, ordered by catalog number and then
         ' epoch, in three-line form. That ascending order is what tle_select's merge depends on.
-        uritxt = "https://www.space-track.org/basicspacedata/query/class/gp/EPOCH/%3Enow-30/orderby/NORAD_CAT_ID,EPOCH/format/3le"
+        uritxt = SPACE_TRACK_URL & "/basicspacedata/query/class/gp/EPOCH/%3Enow-30/orderby/NORAD_CAT_ID,EPOCH/format/3le"
         WebBrowser1.Url = New Uri(uritxt)
 
     End Sub
@@ -1048,7 +1050,7 @@ Public Class Form1
         Label6.Text = txt11
 
         Dim uritxt As String
-        uritxt = "https://www.space-track.org/auth/login"
+        uritxt = SPACE_TRACK_URL & "/auth/login"
         WebBrowser1.Url = New Uri(uritxt)
 
     End Sub
@@ -1064,7 +1066,7 @@ Public Class Form1
         Label6.Text = txt11
 
         Dim uritxt As String
-        uritxt = "https://www.space-track.org/auth/logout"
+        uritxt = SPACE_TRACK_URL & "/auth/logout"
         WebBrowser1.Url = New Uri(uritxt)
     End Sub
     ''' <summary>

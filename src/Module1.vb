@@ -18,6 +18,7 @@ Module Module1
 
    Public SPACE_TRACK_ID As String       'SPACE_TRACKログインID
    Public SPACE_TRACK_PASSWORD As String       'SPACE_TRACKログインパスワード
+   Public SPACE_TRACK_URL As String       'SPACE_TRACKのアドレス
    Public URL1 As String       'ＵＲＬ１
    Public URL2 As String       'ＵＲＬ２
 
