@@ -40,7 +40,7 @@ Module TestFolder
     ''' Runs the action on the first open form that matches, once it shows, from a timer that also
     ''' ticks inside a modal loop (ShowDialog, MsgBox).
     ''' </summary>
-    Public Sub WhenShown(ByVal match As Func(Of Form, Boolean), ByVal action As Action(Of Form))
+    Public Function WhenShown(ByVal match As Func(Of Form, Boolean), ByVal action As Action(Of Form)) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    Dim found = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso match(f))
@@ -49,7 +49,8 @@ Module TestFolder
                                    action(found)
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>Fills TextBox1, TextBox2 ... of the settings screen T and presses its 登録.</summary>
     Public Sub WhenShownSave(Of T As Form)(ByVal ParamArray values As String())
@@ -62,9 +63,12 @@ Module TestFolder
     End Sub
 
     ''' <summary>Answers the next message box (MsgBox) with the given result.</summary>
-    Public Sub AnswerMessageBox(ByVal answer As DialogResult)
-        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = answer)
-    End Sub
+    Public Function AnswerMessageBox(ByVal answer As DialogResult, Optional ByVal shown As Action = Nothing) As Timer
+        Return WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f)
+                                                                               If shown IsNot Nothing Then shown()
+                                                                               f.DialogResult = answer
+                                                                           End Sub)
+    End Function
 
     Public Function ReadLog() As String
         Return File.ReadAllText(FilePath("brilavio.log"))
