@@ -468,8 +468,8 @@ Public Class Form1
             Dim in_file1 As New System.IO.StreamReader(My.Application.Info.DirectoryPath + "\" & dst_file, System.Text.Encoding.GetEncoding(932))
             Dim mst_file1 As New System.IO.StreamReader(My.Application.Info.DirectoryPath + "\" & mst_file, System.Text.Encoding.GetEncoding(932))
             Dim out_file1 As New System.IO.StreamWriter(out_file, False, System.Text.Encoding.GetEncoding("shift_jis"))
-            '起動リストは必ず存在する前提で処理されていく
-            While (mst_file1.Peek() > -1) Or (in_file1.Peek() > -1)
+            '起動リストが先に尽きても、保留中の同じキーは突き合わせ、残りのマスタはそのまま書き出す
+            While (mst_file1.Peek() > -1) Or (in_file1.Peek() > -1) Or (tle_key > kidou_key And tle_key < "9999999999999")
                 If mst_file1.Peek() > -1 Then
                     If tle_key <= kidou_key Then
                         tle_out_data_st1 = mst_file1.ReadLine()
@@ -488,7 +488,7 @@ Public Class Form1
                 End If
 
                 'tleは前提で残りすべてを読む
-                If in_file1.Peek() > -1 Then
+                If in_file1.Peek() > -1 Or tle_key <= kidou_key Then
                     If tle_key > kidou_key Then
                         tle_in_data1 = in_file1.ReadLine()
                         If in_file1.Peek() > -1 Then

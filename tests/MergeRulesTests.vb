@@ -36,4 +36,25 @@ Public Class MergeRulesTests
                      File.ReadAllLines(FilePath("zenteto_new.elm")))
         form.Close()
     End Sub
+
+    ''' <summary>
+    ''' amateur.txt ends at 20, older than the listed set; tle-new.txt ends at 35, unlisted, after a
+    ''' newer set of 30: the listed sets from 20 on are still merged or written as they stand.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateKeepsListedSetsAfterTheDownloadedFileEnds()
+        Fresh()
+        Dim listed = {ElementSet("MY SAT 5", 5, 4), ElementSet("MY SAT 10", 10, 3), ElementSet("MY SAT 20", 20, 1), ElementSet("MY SAT 30", 30, 3), ElementSet("MY SAT 40", 40, 3)}
+        File.WriteAllLines(FilePath("BrilaVio.tle"), listed.SelectMany(Function(s) s))
+        Dim amateur10 = ElementSet("AM 10", 10, 1)
+        File.WriteAllLines(FilePath("amateur.txt"), {ElementSet("AM 3", 3, 1), amateur10, ElementSet("AM 20", 20, 2)}.SelectMany(Function(s) s))
+        Dim new5 = ElementSet("NEW 5", 5, 0.5), new30 = ElementSet("NEW 30", 30, 1)
+        File.WriteAllLines(FilePath("tle-new.txt"), {new5, new30, ElementSet("NEW 35", 35, 1)}.SelectMany(Function(s) s))
+        Dim form = StartForm1()
+        Press(form, "Button2_Click")
+        Dim mine5 = {"MY SAT 5", new5(1), new5(2)}, mine10 = {"MY SAT 10", amateur10(1), amateur10(2)}, mine30 = {"MY SAT 30", new30(1), new30(2)}
+        Assert.Equal({listed(0), mine10, listed(2), listed(3), listed(4)}.SelectMany(Function(s) s), File.ReadAllLines(FilePath("BrilaVio.mc1")))
+        Assert.Equal({mine5, mine10, listed(2), mine30, listed(4)}.SelectMany(Function(s) s), File.ReadAllLines(FilePath("zenteto_solid.elm")))
+        form.Close()
+    End Sub
 End Class
