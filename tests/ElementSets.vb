@@ -4,7 +4,7 @@ Module ElementSets
         Return (number Mod 100).ToString("00") & (number Mod 1000).ToString("000") & "A"
     End Function
 
-    ''' <summary>The key BrilaVio.CSV lists a satellite under: number and designator.</summary>
+    ''' <summary>The key BrilaVio.csv lists a satellite under: number and designator.</summary>
     Public Function CsvKey(ByVal number As Integer) As String
         Return number.ToString("00000") & Designator(number)
     End Function

@@ -10,12 +10,12 @@ Public Class FullRunTests
     Private ReadOnly dialogWatch As Timer = AnswerMessageBox(DialogResult.OK, Sub() dialogShown = True)
 
     ''' <summary>
-    ''' BrilaVio.CSV lists five satellites under names of its own; amateur.txt and tle-new.txt
+    ''' BrilaVio.csv lists five satellites under names of its own; amateur.txt and tle-new.txt
     ''' hold newer sets for some of them, an older one for 47 and sets of unlisted satellites.
     ''' </summary>
     Private Sub WriteSources(ByVal ParamArray extraIni As String())
         Fresh(servers.IniLines(zentetoDir, "1").Concat(extraIni).ToArray())
-        File.WriteAllLines(FilePath("BrilaVio.CSV"), {3, 10, 21, 33, 47}.Select(Function(n) CsvKey(n) & ",MY SAT " & n))
+        File.WriteAllLines(FilePath("BrilaVio.csv"), {3, 10, 21, 33, 47}.Select(Function(n) CsvKey(n) & ",MY SAT " & n))
         File.WriteAllLines(Path.Combine(servers.WebDir, "amateur.txt"),
                            {ElementSet("AM 5", 5, 1), ElementSet("AM 10", 10, 1), ElementSet("AM 33", 33, 1.5), ElementSet("AM 47", 47, 10)}.SelectMany(Function(s) s))
         File.WriteAllLines(Path.Combine(servers.WebDir, "tle-new.txt"),

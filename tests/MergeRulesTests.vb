@@ -17,7 +17,7 @@ Public Class MergeRulesTests
     Public Sub SelectionTakesTheFirstSetOfEachListedKey()
         Fresh()
         WriteTle(alpha, fiveOlder, fiveNewer, seven)
-        File.WriteAllLines(FilePath("BrilaVio.CSV"), {"00000" & Designator(1) & ",MY ALPHA", CsvKey(5) & ",MY FIVE"})
+        File.WriteAllLines(FilePath("BrilaVio.csv"), {"00000" & Designator(1) & ",MY ALPHA", CsvKey(5) & ",MY FIVE"})
         Dim form = StartForm1()
         Press(form, "Button1_Click")
         Assert.Equal({"MY ALPHA", alpha(1), alpha(2), "MY FIVE", fiveOlder(1), fiveOlder(2)}, File.ReadAllLines(FilePath("BrilaVio.tle")))

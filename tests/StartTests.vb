@@ -34,6 +34,40 @@ Public Class StartTests
         form.Close()
     End Sub
 
+    ''' <summary>
+    ''' Started the README's way twice in one copy of the program's folder, the second program ends by
+    ''' itself and leaves only the すでに line in the log.
+    ''' </summary>
+    <Fact>
+    Public Sub SecondStartEndsAtOnce()
+        Dim folder = Path.Combine(Path.GetTempPath(), "brilavio-start-" & Guid.NewGuid().ToString("N"))
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(Dir, "..", "..", "..", "..", "src", "bin", "Release", "net48"), folder)
+        Dim start = Function() Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(Path.Combine(folder, "brilavio"), "brilavio.exe") With {.WorkingDirectory = folder, .UseShellExecute = False})
+        Dim logPath = Path.Combine(folder, "brilavio.log")
+        Dim first = start()
+        Try
+            Dim log = ""
+            Assert.True(WaitFor(Function()
+                                    Threading.Thread.Sleep(500)
+                                    Dim seen = If(File.Exists(logPath), File.ReadAllText(logPath), "")
+                                    Dim settled = seen.Contains("FTPでサーバ側から送信されるファイル") AndAlso seen = log
+                                    log = seen
+                                    Return settled
+                                End Function))
+            Dim ini = File.ReadAllBytes(Path.Combine(folder, "brilavio.ini"))
+            Dim second = start()
+            Assert.True(second.WaitForExit(10000))
+            Dim added = File.ReadAllText(logPath).Substring(log.Length)
+            Assert.Matches("^[^\n]*すでに ＫＳＡＴ＿ＥＬＥＭＥＮＴ プログラム　は起動していると判断し[^\n]*\r\n$", added)
+            Assert.Equal(ini, File.ReadAllBytes(Path.Combine(folder, "brilavio.ini")))
+            Assert.False(first.HasExited)
+        Finally
+            first.Kill()
+            first.WaitForExit()
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub IniValuesFollowSectionAndKey()
         Fresh("[FTP]", "PASSWORD=ftp", "[Space_Track]", "id = user ", "PASSWORD=st")
