@@ -47,9 +47,9 @@ Public Class Form1
                                           Handles Me.FormClosing
         Dim logdata_closing As String
 
-        ' Mode 1 keeps the program resident in the tray: closing only hides the form, so Timer1
-        ' keeps running.
-        If SYSTEM_MODE = "1" Then
+        ' Mode 1 keeps the program resident in the tray: closing by the user only hides the form, so
+        ' Timer1 keeps running. A logoff or shutdown closes it.
+        If SYSTEM_MODE = "1" And e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
             Me.Visible = False
             logdata_closing = " Form1_FormClosing フォーム非表示" & "　" & Now
@@ -586,10 +586,11 @@ Public Class Form1
             Label4.Text = txt3
 
         Catch ex As Exception
-            ' Errors are logged and shown but not rethrown, so callers carry on with whatever
-            ' output was already written.
+            ' Errors are logged, shown and rethrown, so the full run stops before it copies or
+            ' uploads a partial file.
             logmake_sp("tle_match1処理 mst_file: " + mst_file + "  dst_file: " + dst_file + "  out_file: " + out_file + " エラー[" & ex.ToString & "]")
             MsgBox("tle_match1処理 でエラー発生　ＬＯＧ確認をしてください" & ex.ToString)
+            Throw
         End Try
 
     End Sub
@@ -794,7 +795,8 @@ Public Class Form1
         Call tle_read()
 
         Button8.Enabled = True
-        ' Written after tle_read returns, even when it gave up after five attempts.
+        ' Not written when tle_read gave up after five attempts.
+        If retry_cnt >= 5 Then Exit Sub
         DOWNLOAD_YYMMDD = Now.ToString()
         Label3.Text = "前回ダウロード日付け　" & DOWNLOAD_YYMMDD
         SetINIValue(DOWNLOAD_YYMMDD, "YYMMDD", "DOWNLOAD", My.Application.Info.DirectoryPath + "\brilavio.ini")
@@ -1174,7 +1176,7 @@ Public Class Form1
 
         Try
             Dim srcFileName As String = FTP_SEND_FILE
-            Dim dstUri As Uri = New Uri("ftp://" + FTP_SERVER + SVER_SEND_FILE)
+            Dim dstUri As Uri = New Uri("ftp://" + FTP_SERVER + If(FTP_SERVER_PORT = "", "", ":" + FTP_SERVER_PORT) + SVER_SEND_FILE)
             Dim ftpReq As FtpWebRequest = DirectCast(WebRequest.Create(dstUri), FtpWebRequest)
             ftpReq.Credentials = New NetworkCredential(FTP_USERID, FTP_PASSWORD)
             ftpReq.Method = "STOR"
@@ -1253,11 +1255,11 @@ Public Class Form1
             logdata_file_copy = "copy処理  エラー[" & ex.ToString & "]"
             logmake_sp(logdata_file_copy)
             MsgBox("copy処理 でエラー発生　ＬＯＧ確認をしてください" & ex.ToString)
+            Exit Sub
         End Try
 
         Label2.Text = "コピー完了"
 
-        ' Set after the Try, so the copy date is recorded even when File.Copy failed.
         UP_DATE_YYMMDD = Now.ToString()
         Label5.Text = "前回コピー日付け　" & UP_DATE_YYMMDD
 
@@ -1286,24 +1288,30 @@ Public Class Form1
         ' uploaded.
         retry_cnt = 0
 
-        ' Tleダウンロード　処理
-        Call tle_download()
-        'TLE整合対象データ抽出　処理
-        Call tle_mathing()
-        'TLE更新１  'tle-new.txt.txtをBrilaVio.tleに更新  処理
-        Call tle_update()
+        ' A step that fails ends the run with a message, so the timer and menu are enabled again.
+        Try
+            ' Tleダウンロード　処理
+            Call tle_download()
+            'TLE整合対象データ抽出　処理
+            Call tle_mathing()
+            'TLE更新１  'tle-new.txt.txtをBrilaVio.tleに更新  処理
+            Call tle_update()
 
-        ' tle行数カウント
-        Call zenteto_solid_cnt_calc(FTP_SEND_FILE, tle_cnt)
-        ' Tle.txt行数表示
-        Label8.Text = "zenteto_solidのＴＬＥデータ件数 " & Str(tle_cnt)
-        Label8.Refresh()
+            ' tle行数カウント
+            Call zenteto_solid_cnt_calc(FTP_SEND_FILE, tle_cnt)
+            ' Tle.txt行数表示
+            Label8.Text = "zenteto_solidのＴＬＥデータ件数 " & Str(tle_cnt)
+            Label8.Refresh()
 
-        Call file_copy()
-        If FTP_AUTO_SEND = "1" Then
-            Call ftp_proc()
-            Label2.Text = "コピー完了" + vbCrLf + "ＦＴＰ完了"
-        End If
+            Call file_copy()
+            If FTP_AUTO_SEND = "1" Then
+                Call ftp_proc()
+                Label2.Text = "コピー完了" + vbCrLf + "ＦＴＰ完了"
+            End If
+        Catch ex As Exception
+            logmake_sp("ＴＬＥダウンロード処理  エラー[" & ex.ToString & "]")
+            MsgBox("ＴＬＥダウンロード処理 でエラー発生　ＬＯＧ確認をしてください" & ex.ToString)
+        End Try
 
         ProgressBar1.Visible = False
 

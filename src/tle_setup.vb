@@ -2,8 +2,8 @@ Public Class tle_setup
     Dim c_inx As Double
     Dim l_inx As Integer
     ''' <summary>
-    ''' Set to 1 by a cell click and back to 0 after a delete prompt. Button2 does nothing while it
-    ''' is 0.
+    ''' Set to 1 by a click on a row's cell, and back to 0 by a click on a column header or after a
+    ''' delete prompt. Button2 does nothing while it is 0.
     ''' </summary>
     Dim eisei_sel_sw As Integer = 0
     Dim alt_sw As Integer = 0
@@ -90,7 +90,7 @@ Public Class tle_setup
     Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         c_inx = e.ColumnIndex
         l_inx = e.RowIndex
-        eisei_sel_sw = 1
+        eisei_sel_sw = If(e.RowIndex < 0, 0, 1)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -120,9 +120,9 @@ Public Class tle_setup
 
         DataGridView1.Rows.Add()
         line = DataGridView1.RowCount - 1
-        DataGridView1.Item(0, line).Value = TextBox1.Text
-        DataGridView1.Item(1, line).Value = TextBox2.Text
-        DataGridView1.Item(2, line).Value = TextBox3.Text
+        DataGridView1.Item(0, line).Value = TextBox1.Text.Trim
+        DataGridView1.Item(1, line).Value = TextBox2.Text.Trim
+        DataGridView1.Item(2, line).Value = TextBox3.Text.Trim
 
         moji = "衛星情報　" & TextBox1.Text & "   " & TextBox2.Text & "   " & TextBox3.Text & " が追加されました。"
         Call logmake_sp(moji)
@@ -142,7 +142,7 @@ Public Class tle_setup
         Dim moji As String
 
         If eisei_sel_sw <> 0 Then
-            ' l_inx is the row from the last CellClick. A click on a column header gives -1.
+            ' l_inx is the row from the last CellClick.
             res = MsgBox("衛星情報　" & Me.DataGridView1.Item(0, l_inx).Value & "  " & Me.DataGridView1.Item(1, l_inx).Value & "  " & Me.DataGridView1.Item(2, l_inx).Value & "  を削除しますか？", MsgBoxStyle.YesNo)
             If res = vbYes Then
                 moji = "衛星情報　" & Me.DataGridView1.Item(0, l_inx).Value & "  " & Me.DataGridView1.Item(1, l_inx).Value & "  " & Me.DataGridView1.Item(2, l_inx).Value & "  を削除しました"
@@ -171,6 +171,8 @@ Public Class tle_setup
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
+        ' A column header click sorts the grid by that column, so the key order is restored first.
+        DataGridView1.Sort(New RowComparer(SortOrder.Ascending))
         ' Passing False overwrites the file rather than appending to it.
         Dim soc As New System.IO.StreamWriter( _
         My.Application.Info.DirectoryPath + "\BrilaVio.csv", _
@@ -410,8 +412,8 @@ Public Class tle_setup
         End Sub
 
         ''' <summary>
-        ''' Rows are ordered by number, then by designator, then by name. Each field is compared as
-        ''' text, so "10000" sorts before "9999".
+        ''' Rows are ordered by number, then by designator, then by name. Each field is compared by
+        ''' character code, as the merges compare keys, so "10000" sorts before "9999".
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer _
             Implements IComparer.Compare
@@ -423,17 +425,17 @@ Public Class tle_setup
             Dim sortValue2 As String = dgRow2.Cells(0).Value.ToString()
 
             Dim result As Integer
-            result = String.Compare(sortValue1, sortValue2)
+            result = String.CompareOrdinal(sortValue1, sortValue2)
 
             If result = 0 Then
                 sortValue1 = dgRow1.Cells(1).Value.ToString()
                 sortValue2 = dgRow2.Cells(1).Value.ToString()
-                result = String.Compare(sortValue1, sortValue2)
+                result = String.CompareOrdinal(sortValue1, sortValue2)
             End If
             If result = 0 Then
                 sortValue1 = dgRow1.Cells(2).Value.ToString()
                 sortValue2 = dgRow2.Cells(2).Value.ToString()
-                result = String.Compare(sortValue1, sortValue2)
+                result = String.CompareOrdinal(sortValue1, sortValue2)
             End If
             '結果を返す
             Return result * sortOrderModifier

@@ -73,6 +73,19 @@ Public Class FullRunTests
     End Sub
 
     <Fact>
+    Public Sub FullRunThatFailsSaysSoStopsAndKeepsTheTimerAndMenu()
+        WriteSources()
+        File.WriteAllLines(FilePath("BrilaVio.csv"), {CsvKey(3)})
+        Dim form = StartForm1()
+        form.Button6.PerformClick()
+        Assert.True(dialogShown)
+        Assert.False(File.Exists(Path.Combine(zentetoDir, "zenteto_solid.elm")))
+        Assert.True(form.Timer1.Enabled)
+        Assert.True(form.MenuStrip1.Enabled)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub AutoRunRunsOnceADayFromItsTime()
         WriteSources("[EXEC]", "TIME=00:00", "EXECDATE1=2000/01/01,00:00")
         Dim form = StartForm1()

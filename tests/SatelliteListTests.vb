@@ -47,6 +47,7 @@ Public Class SatelliteListTests
                               Assert.Equal(2, setup.DataGridView1.RowCount)
                               Add(setup, "25544", "98067A", "ISS B")
                               Add(setup, "10000", "02002B", "NEW")
+                              setup.DataGridView1.Sort(setup.DataGridView1.Columns(2), ComponentModel.ListSortDirection.Descending)
                               setup.Button4.PerformClick()
                           End Sub)
         Assert.Equal({"1000002002B,NEW", "2554498067A,ISS", "2554498067A,ISS B", "9999901001A,OLD"}, ReadCsv())
@@ -61,7 +62,10 @@ Public Class SatelliteListTests
                               Answering(DialogResult.OK, Sub() Add(setup, "25544", "", "ISS"))
                               Answering(DialogResult.OK, Sub() Add(setup, "25544", "98067A", ""))
                               Answering(DialogResult.OK, Sub() Add(setup, "25544", "98067A", "ISS"))
-                              Assert.Equal(1, setup.DataGridView1.RowCount)
+                              Add(setup, "10000 ", "02002B ", "NEW ")
+                              Answering(DialogResult.OK, Sub() Add(setup, "10000 ", "02002B ", "NEW "))
+                              Assert.Equal(2, setup.DataGridView1.RowCount)
+                              AnswerMessageBox(DialogResult.Yes)
                           End Sub)
     End Sub
 
@@ -87,6 +91,10 @@ Public Class SatelliteListTests
         WriteCsv("0729207052A,NOAA", "2554498067A,ISS")
         WithSatelliteList(Sub(setup)
                               Dim onCellClick = GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                              ' Windows raises CellClick for a column header with row -1; Mono raises none.
+                              GetType(brilavio.tle_setup).GetMethod("DataGridView1_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(setup, {setup.DataGridView1, New DataGridViewCellEventArgs(0, -1)})
+                              setup.Button2.PerformClick()
+                              Assert.Equal(2, setup.DataGridView1.RowCount)
                               onCellClick.Invoke(setup.DataGridView1, {New DataGridViewCellEventArgs(0, 0)})
                               Answering(DialogResult.Yes, Sub() setup.Button2.PerformClick())
                               Assert.Equal(1, setup.DataGridView1.RowCount)

@@ -17,6 +17,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub TrayModeHidesOnCloseAndEndsAtShutdown()
+        Fresh("[SYSTEM]", "MODE=1")
+        Dim form = StartForm1()
+        form.Close()
+        Assert.Contains("フォーム非表示", ReadLog())
+        Dim shutdown As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+        GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {shutdown})
+        Assert.False(shutdown.Cancel)
+        Assert.Contains("プログラム終了", ReadLog())
+        form.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ValuesInTheFileAreReadAndKept()
         Dim today = DateTime.Now.ToString("yyyy/MM/dd")
         Fresh("[SYSTEM]", "MODE=0", "[EXEC]", "TIME=23:59", "EXECDATE1=" & today & ",23:59",
