@@ -575,15 +575,9 @@ Public Class Form1
             Label2.Text = Label2.Text & "参照データ数  " & tle_select_cnt.ToString("000") & "  " & "スキップ数  " & Str(zumi_cnt) & "  " & "tleデータ数 " & Str(get_cnt) & "  " & "一致データ数 " & Str(put_cnt) & vbCrLf
             Label4.Text = Label4.Text & " 差し替え数  " & Str(hinitite1) & "  " & "コピー数   " & Str(hinitite2) & vbCrLf
 
-            Dim txt1 As String
-            txt1 = Label2.Text
-            logmake_sp(txt1)
-            Label2.Text = txt1
+            logmake_sp(Label2.Text)
 
-            Dim txt3 As String
-            txt3 = Label4.Text
-            logmake_sp(txt3)
-            Label4.Text = txt3
+            logmake_sp(Label4.Text)
 
         Catch ex As Exception
             ' Errors are logged, shown and rethrown, so the full run stops before it copies or
@@ -609,7 +603,7 @@ Public Class Form1
         Dim tle_select_cnt, get_cnt, put_cnt, zumi_cnt, hinitite1, hinitite2, dst_chk As Integer
         Dim tle_in_data1, tle_in_data2 As String
         Dim tle_in_kidou1, tle_in_kidou2, tle_in_kidou3, zenteto1_hi, zenteto2_hi As String
-        Dim mst_key, tle_key, txt1, txt3 As String
+        Dim mst_key, tle_key, txt1 As String
         Dim hozon_file_line As String
 
         dst_chk = 0
@@ -739,13 +733,9 @@ Public Class Form1
 
         Label4.Text = Str(hinitite1) + "     " + Str(hinitite2)
 
-        txt1 = Label2.Text
-        logmake_sp(txt1)
-        Label2.Text = txt1
+        logmake_sp(Label2.Text)
 
-        txt3 = Label4.Text
-        logmake_sp(txt3)
-        Label4.Text = txt3
+        logmake_sp(Label4.Text)
 
     End Sub
     '-----ZENTETO.ELM更新 終了----------------------------------------------------
@@ -801,10 +791,7 @@ Public Class Form1
         Label3.Text = "前回ダウロード日付け　" & DOWNLOAD_YYMMDD
         SetINIValue(DOWNLOAD_YYMMDD, "YYMMDD", "DOWNLOAD", My.Application.Info.DirectoryPath + "\brilavio.ini")
 
-        Dim txt1 As String
-        txt1 = Label3.Text
-        logmake_sp(txt1)
-        Label3.Text = txt1
+        logmake_sp(Label3.Text)
 
     End Sub
 
@@ -849,10 +836,7 @@ Public Class Form1
                 stage += 1
 
                 Label1.Text = "実行ステージ　" & Str(stage)
-                Dim txt As String
-                txt = Label1.Text
-                logmake_sp(txt)
-                Label1.Text = txt
+                logmake_sp(Label1.Text)
 
             End While
 
@@ -969,10 +953,7 @@ Public Class Form1
         inputs(0).InvokeMember("click")
         Label6.Text = "ダウロード処理　ログイン"
 
-        Dim txt As String
-        txt = Label6.Text
-        logmake_sp(txt)
-        Label6.Text = txt
+        logmake_sp(Label6.Text)
 
     End Sub
 
@@ -982,10 +963,7 @@ Public Class Form1
 
         Label6.Text = "ダウロード処理　ダウンロード"
 
-        Dim txt As String
-        txt = Label6.Text
-        logmake_sp(txt)
-        Label6.Text = txt
+        logmake_sp(Label6.Text)
 
     End Sub
 
@@ -994,10 +972,7 @@ Public Class Form1
         Label6.Text = "ダウロード処理　ＴＬＥ取得"
         Label6.Refresh()
 
-        Dim txt11 As String
-        txt11 = Label6.Text
-        logmake_sp(txt11)
-        Label6.Text = txt11
+        logmake_sp(Label6.Text)
 
         Dim uritxt As String
         ' Asks for sets with an epoch within the last 30 days, ordered by catalog number and then
@@ -1011,10 +986,7 @@ Public Class Form1
 
         Label6.Text = "ダウロード処理　ファイル化 "
         Label6.Refresh()
-        Dim txt11 As String
-        txt11 = Label6.Text
-        logmake_sp(txt11)
-        Label6.Text = txt11
+        logmake_sp(Label6.Text)
 
         'ファイル化
         Dim getStr As String
@@ -1046,10 +1018,7 @@ Public Class Form1
         Label6.Text = "ダウロード処理　ログイン "
         Label6.Refresh()
 
-        Dim txt11 As String
-        txt11 = Label6.Text
-        logmake_sp(txt11)
-        Label6.Text = txt11
+        logmake_sp(Label6.Text)
 
         Dim uritxt As String
         uritxt = SPACE_TRACK_URL & "/auth/login"
@@ -1062,10 +1031,7 @@ Public Class Form1
         Label6.Text = "ダウロード処理　ログアウト "
         Label6.Refresh()
 
-        Dim txt11 As String
-        txt11 = Label6.Text
-        logmake_sp(txt11)
-        Label6.Text = txt11
+        logmake_sp(Label6.Text)
 
         Dim uritxt As String
         uritxt = SPACE_TRACK_URL & "/auth/logout"
@@ -1082,10 +1048,7 @@ Public Class Form1
         ProgressBar1.Value = stage
         Label1.Text = "実行ステージ　" & Str(stage)
 
-        Dim txt As String
-        txt = Label1.Text
-        logmake_sp(txt)
-        Label1.Text = txt
+        logmake_sp(Label1.Text)
 
     End Sub
 
@@ -1095,10 +1058,7 @@ Public Class Form1
         ProgressBar1.Value = stage
         Label1.Text = "実行ステージ　" & Str(stage)
 
-        Dim txt As String
-        txt = Label1.Text
-        logmake_sp(txt)
-        Label1.Text = txt
+        logmake_sp(Label1.Text)
 
     End Sub
     Private Sub url_downloaｄ()
@@ -1107,10 +1067,7 @@ Public Class Form1
         Label6.Text = "ダウロード処理　ファイル化２ "
         Label6.Refresh()
 
-        Dim txt11 As String
-        txt11 = Label6.Text
-        logmake_sp(txt11)
-        Label6.Text = txt11
+        logmake_sp(Label6.Text)
 
         ' Both files are fetched in one Try, so if the first download fails the second is not
         ' attempted.
@@ -1167,10 +1124,7 @@ Public Class Form1
         Label6.Text = "ＦＴＰ処理　"
         Label6.Refresh()
 
-        Dim txt As String
-        txt = Label6.Text
-        logmake_sp(txt)
-        Label6.Text = txt
+        logmake_sp(Label6.Text)
 
         Label4.Text = ""
 
@@ -1217,10 +1171,7 @@ Public Class Form1
         Call zenteto_solid_cnt_calc(FTP_SEND_FILE, tle_cnt)
         Label8.Text = "zenteto_solidのＴＬＥデータ件数 " & Str(tle_cnt)
 
-        Dim txt2 As String
-        txt2 = Label8.Text
-        logmake_sp(txt2)
-        Label8.Text = txt2
+        logmake_sp(Label8.Text)
 
     End Sub
 
@@ -1241,10 +1192,7 @@ Public Class Form1
 
         Label6.Text = "コピー処理　"
 
-        Dim txt As String
-        txt = Label6.Text
-        logmake_sp(txt)
-        Label6.Text = txt
+        logmake_sp(Label6.Text)
 
         Label4.Text = ""
         Try
