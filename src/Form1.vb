@@ -910,7 +910,7 @@ Public Class Form1
                 End If
                 logmake_sp("tle_read　リトライ　tle_cnt　" & tle_cnt & " retry_cnt " & retry_cnt)
             Else
-                url_downloaｄ()
+                url_download()
                 Exit While
             End If
 
@@ -1061,8 +1061,8 @@ Public Class Form1
         logmake_sp(Label1.Text)
 
     End Sub
-    Private Sub url_downloaｄ()
-        Dim logdata_url_downloaｄ As String
+    Private Sub url_download()
+        Dim logdata_url_download As String
 
         Label6.Text = "ダウロード処理　ファイル化２ "
         Label6.Refresh()
@@ -1074,18 +1074,18 @@ Public Class Form1
         Using wc As New WebClient()
             Try
                 wc.DownloadFile(URL1, My.Application.Info.DirectoryPath + "\tle-new.txt")
-                logdata_url_downloaｄ = URL1 & "　から　" & My.Application.Info.DirectoryPath + "\tle-new.txt にコピー完了"
-                logmake_sp(logdata_url_downloaｄ)
+                logdata_url_download = URL1 & "　から　" & My.Application.Info.DirectoryPath + "\tle-new.txt にコピー完了"
+                logmake_sp(logdata_url_download)
 
                 wc.DownloadFile(URL2, My.Application.Info.DirectoryPath + "\amateur.txt")
 
-                logdata_url_downloaｄ = URL2 & "　から　" & My.Application.Info.DirectoryPath + "\amateur.txt にコピー完了"
-                logmake_sp(logdata_url_downloaｄ)
+                logdata_url_download = URL2 & "　から　" & My.Application.Info.DirectoryPath + "\amateur.txt にコピー完了"
+                logmake_sp(logdata_url_download)
                 wc.Dispose()
 
             Catch ex As Exception
-                logdata_url_downloaｄ = "ダウロード処理　ファイル化２  エラー[" & ex.ToString & "]"
-                logmake_sp(logdata_url_downloaｄ)
+                logdata_url_download = "ダウロード処理　ファイル化２  エラー[" & ex.ToString & "]"
+                logmake_sp(logdata_url_download)
             End Try
         End Using
 
