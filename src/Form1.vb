@@ -64,11 +64,7 @@ Public Class Form1
         End If
 
     End Sub
-    ''' <summary>
-    ''' Declared as a String but used only as a number. VB converts it on each += and comparison, so
-    ''' it behaves as a counter.
-    ''' </summary>
-    Private stage As String = 0
+    Private stage As Integer = 0
     Private tle_cnt As Integer = 0
     Private retry_cnt As Integer = 0
 
