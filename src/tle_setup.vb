@@ -8,7 +8,7 @@ Public Class tle_setup
     Dim eisei_sel_sw As Integer = 0
     Dim alt_sw As Integer = 0
 
-    Private Sub Form2_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub tle_setup_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' alt_sw is 1 while there are unsaved additions or deletions. Answering No keeps the form
         ' open.
@@ -25,7 +25,7 @@ Public Class tle_setup
         End If
     End Sub
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub tle_setup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Call logmake_sp("ＴＬＥ情報セットアップ開始")
 
         Dim grid As DataGridView = DataGridView1
